@@ -332,9 +332,7 @@ Public Class frm_main
                 iErrstep = 250
             Else
                 iErrstep = 260
-                ' Registry value names are not case sensitive, so "open" is the same value as
-                ' "OPEN".
-                clsReg.CreateValue(cls_NGSRegistry.ERegistryPossibleRoots.HKEY_CURRENT_USER, sPath, "open", sProgname)
+                clsReg.CreateValue(cls_NGSRegistry.ERegistryPossibleRoots.HKEY_CURRENT_USER, sPath, "OPEN", sProgname)
                 iErrstep = 270
             End If
 
