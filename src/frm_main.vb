@@ -346,7 +346,7 @@ Public Class frm_main
     End Function
 
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
-        PictureBox1.Visible = fkt_addExcelAddin("", TextBox1.Text)
+        PictureBox1.Visible = Not fkt_addExcelAddin("", TextBox1.Text)
     End Sub
 
 
