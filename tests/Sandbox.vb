@@ -3,8 +3,8 @@
 
 ''' <summary>
 ''' Each started program keeps its registry (HOME) and event log (MONO_EVENTLOG_TYPE) in a
-''' temporary folder; the test process gets its own from the README's test command, so that no
-''' test touches the machine's own.
+''' temporary folder; the test process gets its own, and the share table (CES_SHARE_TABLE) and
+''' stubs/ on PATH, from the README's test command, so that no test touches the machine's own.
 ''' </summary>
 Friend Module Sandbox
     Friend ReadOnly IsMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
@@ -52,6 +52,12 @@ Friend Module Sandbox
     ' The Excel options values the program wrote under sRoot.
     Friend Function ExcelOptionsXml(ByVal sRoot As String) As String
         Return File.ReadAllText(Path.Combine(sRoot, ".mono", "registry", "CurrentUser", ExcelOptions.ToLower().Replace("\", "/"), "values.xml"))
+    End Function
+
+    ' The share recorded under sName in the share table of the stand-ins in stubs/, or "".
+    Friend Function ShareRecord(ByVal sName As String) As String
+        Dim sFile As String = Path.Combine(Environment.GetEnvironmentVariable("CES_SHARE_TABLE"), sName)
+        Return If(File.Exists(sFile), File.ReadAllText(sFile), "")
     End Function
 
     Friend Function AppDataPath(ByVal sName As String) As String
