@@ -389,6 +389,7 @@ Public Class frm_main
         Dim oManagementClass As Management.ManagementClass
         Dim InParam As Management.ManagementBaseObject
         Dim sPath As String
+        Dim bNetShared As Boolean = False
         Try
             If sFolderPath.Length <= 3 Or sShareName.Length <= 1 Then
                 Return False
@@ -397,14 +398,16 @@ Public Class frm_main
             '   Verzeichnis freigeben
             '---------------------------------
             sPath = Chr(34) & sFolderPath & Chr(34)
-            sCmd = "net share " & sShareName & "=" & sPath & " /GRANT:everyone,FULL /unlimited"
+            sCmd = "share " & sShareName & "=" & sPath & " /GRANT:everyone,FULL /unlimited"
             ' Both values are pasted into a command line, so net share only runs when the name has
             ' no quote, space or slash and the path has no quote.
             If sShareName.IndexOfAny(New Char() {Chr(34), " "c, "/"c}) < 0 AndAlso sFolderPath.IndexOf(Chr(34)) < 0 Then
-                ' Shell returns without waiting, so the order against the WMI call below is not
-                ' fixed. If the share already exists when Create runs, Create returns a nonzero
-                ' code and this function returns False.
-                Shell(sCmd, AppWinStyle.Hide, False)
+                ' net share is waited for, so it does not race the WMI call below; where it made
+                ' the share, Create finds the name taken, and the share still counts as made.
+                Using oNet As Process = Process.Start(New ProcessStartInfo("net", sCmd) With {.UseShellExecute = False, .CreateNoWindow = True})
+                    oNet.WaitForExit()
+                    bNetShared = (oNet.ExitCode = 0)
+                End Using
             End If
 
 
@@ -418,7 +421,7 @@ Public Class frm_main
             InParam("Type") = 0
 
             If Not oManagementClass.InvokeMethod _
-            ("Create", InParam, Nothing).Properties("ReturnValue").Value = 0 Then
+            ("Create", InParam, Nothing).Properties("ReturnValue").Value = 0 AndAlso Not bNetShared Then
                 Return False
             End If
             Return True

@@ -12,6 +12,10 @@ Public Class ShareTests
         Assert.Contains("Path=" & sFolder, ShareRecord(sName))
         Assert.Contains("Source: " & sName, LogText(sRoot))
         Assert.Contains("Share Folder: >" & sFolder & "<", LogText(sRoot))
+        ' net share runs to its end first and makes the share with its grant; Create then finds
+        ' the name taken, and the share still counts as made.
+        Assert.Contains("Grant=everyone,FULL", ShareRecord(sName))
+        Assert.Contains("Set first True", LogText(sRoot))
     End Sub
 
     <Fact>
@@ -29,7 +33,6 @@ Public Class ShareTests
             oForm.txt_folderPath.Text = sFolder
             oForm.txt_Sharename.Text = sName
             oForm.Button5.PerformClick()
-            ' net share and Win32_Share.Create both run; either may make the share first.
             Assert.Contains("Path=" & sFolder, ShareRecord(sName))
         End Using
     End Sub
