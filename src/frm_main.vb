@@ -219,7 +219,7 @@ Public Class frm_main
              "Everyone", FileSystemRights.Modify, _
              InheritanceFlags.ContainerInherit Or _
              InheritanceFlags.ObjectInherit, _
-             PropagationFlags.InheritOnly, _
+             PropagationFlags.None, _
              AccessControlType.Allow))
 
             ' Set the new access settings. 
@@ -232,7 +232,7 @@ Public Class frm_main
              "Users", FileSystemRights.Modify, _
              InheritanceFlags.ContainerInherit Or _
              InheritanceFlags.ObjectInherit, _
-             PropagationFlags.InheritOnly, _
+             PropagationFlags.None, _
              AccessControlType.Allow))
 
             ' Set the new access settings. 
@@ -258,7 +258,7 @@ Public Class frm_main
              Rights, _
              InheritanceFlags.ContainerInherit Or _
              InheritanceFlags.ObjectInherit, _
-             PropagationFlags.InheritOnly, _
+             PropagationFlags.None, _
              ControlType))
 
             ' Set the new access settings.
