@@ -65,7 +65,7 @@ Public Class frm_main
             bShareFolder = fkt_shareFolder(gl_sShareFolderPath, gl_sShareName)
             WriteToEventLog("Set first " & bShareFolder.ToString & "/ Set second " & bShareFolder2.ToString & _
                             " Share Folder: >" & gl_sShareFolderPath & "<  Share Name: >" & gl_sShareName & "<", gl_sShareName)
-        Else
+        ElseIf gl_sShareFolderPath.Length > 0 Or gl_sShareName.Length > 0 Then
             WriteToEventLog("Share Folder Error: Check Parameter >" & gl_sShareFolderPath & "<  Share Name: >" & gl_sShareName & "<", gl_sShareName)
         End If
         '---------------------------------
@@ -291,6 +291,7 @@ Public Class frm_main
         Dim sExcelVersionNumber As String
         Dim sProgname As String
         Dim iRegVal As Integer
+        Dim bResult As Boolean = False
         Try
             '----------------------------------
             '   Excel addin eintragen fuer excel 2010
@@ -310,7 +311,8 @@ Public Class frm_main
                 iErrstep = 170
                 ' The first entry is OPEN, further ones OPEN1, OPEN2 and so on; the first free
                 ' slot is taken. Existing entries with the same name are not looked for, so each
-                ' run takes another slot. If OPEN1 to OPEN100 are all taken, nothing is written.
+                ' run takes another slot. If OPEN1 to OPEN100 are all taken, nothing is written
+                ' and False is returned.
                 For iRegVal = 1 To 100
                     iErrstep = 180
                     If clsReg.QueryValue(cls_NGSRegistry.ERegistryPossibleRoots.HKEY_CURRENT_USER, sPath _
@@ -321,6 +323,7 @@ Public Class frm_main
                         If clsReg.CreateValue(cls_NGSRegistry.ERegistryPossibleRoots.HKEY_CURRENT_USER, sPath, "OPEN" & iRegVal.ToString,
                                               sProgname) Then
                             iErrstep = 200
+                            bResult = True
                         Else
                             iErrstep = 210
                         End If
@@ -332,12 +335,12 @@ Public Class frm_main
                 iErrstep = 250
             Else
                 iErrstep = 260
-                clsReg.CreateValue(cls_NGSRegistry.ERegistryPossibleRoots.HKEY_CURRENT_USER, sPath, "OPEN", sProgname)
+                bResult = clsReg.CreateValue(cls_NGSRegistry.ERegistryPossibleRoots.HKEY_CURRENT_USER, sPath, "OPEN", sProgname)
                 iErrstep = 270
             End If
 
-            ' True whenever no exception occurred; the result of CreateValue does not change it.
-            Return True
+            ' True only where CreateValue wrote the value.
+            Return bResult
         Catch ex As Exception
             Return False
         Finally
@@ -372,7 +375,7 @@ Public Class frm_main
             permission.AllowOrDeny = True
             rules.Add(permission)
 
-            api_status = SharedFolder.ShareExistingFolder(txt_Sharename.Text, txt_Sharename.Text, txt_folderPath.Text, rules, Nothing)
+            api_status = SharedFolder.ShareExistingFolder(sShareName, sShareName, sFolderPath, rules, Nothing)
             ' A nonzero status counts as failure.
             If api_status > 0 Then
                 Return False
