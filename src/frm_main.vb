@@ -84,7 +84,6 @@ Public Class frm_main
         Dim iErrStep As Integer = 10
         Dim ex As Exception
         Dim bresult As Boolean
-        Dim blFound As Boolean
         Try
             iErrStep = 20
             If IsNothing(cmdArgs) = True Then
@@ -98,26 +97,23 @@ Public Class frm_main
                     ' Element 0 is the program's own path; it matches no switch and is skipped.
                     For i = 0 To UBound(cmdArgs)
 
-                        blFound = True
-
-                        ' blFound is always True here, so each test reduces to the prefix match
-                        ' itself; the prefix is checked on the trimmed upper-case argument, so
-                        ' switches match in any case.
-                        If blFound = (Mid(Trim(cmdArgs(i).ToUpper), 1, 13) = "/APPLICATION:") Then
+                        ' The prefix is checked on the trimmed upper-case argument, so switches
+                        ' match in any case.
+                        If Mid(Trim(cmdArgs(i).ToUpper), 1, 13) = "/APPLICATION:" Then
                             ' Mid is 1-based: position 14 is the first character after the
                             ' 13-character prefix, so "/APPLICATION:Foo" yields "Foo" in its
                             ' original case. /APPLICATION and /APPDATAFOLDER may repeat and
                             ' accumulate; the other switches keep the last value given.
                             gl_commandApplication.Add(Trim(Mid(cmdArgs(i), 14)))
-                        ElseIf blFound = (Mid(Trim(cmdArgs(i).ToUpper), 1, 15) = "/APPDATAFOLDER:") Then
+                        ElseIf Mid(Trim(cmdArgs(i).ToUpper), 1, 15) = "/APPDATAFOLDER:" Then
                             gl_commandAppDataFolder.Add(Trim(Mid(cmdArgs(i), 16)))
-                        ElseIf blFound = (Mid(Trim(cmdArgs(i).ToUpper), 1, 16) = "/EXCELADDINNAME:") Then
+                        ElseIf Mid(Trim(cmdArgs(i).ToUpper), 1, 16) = "/EXCELADDINNAME:" Then
                             gl_sEXCELADDINNAME = Trim(Mid(cmdArgs(i), 17))
-                        ElseIf blFound = (Mid(Trim(cmdArgs(i).ToUpper), 1, 16) = "/EXCELADDINPATH:") Then
+                        ElseIf Mid(Trim(cmdArgs(i).ToUpper), 1, 16) = "/EXCELADDINPATH:" Then
                             gl_sEXCELADDINPATH = Trim(Mid(cmdArgs(i), 17))
-                        ElseIf blFound = (Mid(Trim(cmdArgs(i).ToUpper), 1, 13) = "/SHAREFOLDER:") Then
+                        ElseIf Mid(Trim(cmdArgs(i).ToUpper), 1, 13) = "/SHAREFOLDER:" Then
                             gl_sShareFolderPath = Trim(Mid(cmdArgs(i), 14))
-                        ElseIf blFound = (Mid(Trim(cmdArgs(i).ToUpper), 1, 11) = "/SHARENAME:") Then
+                        ElseIf Mid(Trim(cmdArgs(i).ToUpper), 1, 11) = "/SHARENAME:" Then
                             gl_sShareName = Trim(Mid(cmdArgs(i), 12))
 
                         End If
