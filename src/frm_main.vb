@@ -43,7 +43,7 @@ Public Class frm_main
         gl_sPathAllUserApplication = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)
         For Each sAppDataFolder In gl_commandAppDataFolder
             ' With the usual common data folder this gives e.g. C:\ProgramData\TUSReport2\.
-            sPath = gl_sPathAllUserApplication.ToString & "\" & sAppDataFolder & "\"
+            sPath = gl_sPathAllUserApplication & "\" & sAppDataFolder & "\"
             bSecurityOk = SetUserRights(sPath)
             If bSecurityOk Then
                 WriteToEventLog("Set User Right to: " & sPath, sAppDataFolder)
@@ -184,7 +184,7 @@ Public Class frm_main
         Dim sPath As String
 
         ' gl_sPathAllUserApplication is set in Load, which runs before any click.
-        sPath = gl_sPathAllUserApplication.ToString & "\" & txt_appdatafolder.Text & "\"
+        sPath = gl_sPathAllUserApplication & "\" & txt_appdatafolder.Text & "\"
 
         bRet = SetUserRights(sPath)
         If bRet Then
@@ -272,7 +272,7 @@ Public Class frm_main
         Dim bRet As Boolean
         Dim sPath As String
 
-        sPath = gl_sPathAllUserApplication.ToString & "\" & txt_appdatafolder.Text & "\"
+        sPath = gl_sPathAllUserApplication & "\" & txt_appdatafolder.Text & "\"
 
         bRet = AddDirectorySecurity(sPath, "everyone", System.Security.AccessControl.FileSystemRights.Write, System.Security.AccessControl.AccessControlType.Allow)
         If bRet Then
