@@ -373,7 +373,7 @@ Public Class frm_main
 
             api_status = SharedFolder.ShareExistingFolder(sShareName, sShareName, sFolderPath, rules, Nothing)
             ' A nonzero status counts as failure.
-            If api_status > 0 Then
+            If api_status > SharedFolder.NET_API_STATUS.Success Then
                 Return False
             End If
 
@@ -416,11 +416,11 @@ Public Class frm_main
             InParam("Description") = sShareName
             InParam("Name") = sShareName
             InParam("Path") = sFolderPath
-            ' Type 0 is a disk drive share; a ReturnValue of 0 means the share was created.
+            ' Type 0 is a disk drive share.
             InParam("Type") = 0
 
             If Not oManagementClass.InvokeMethod _
-            ("Create", InParam, Nothing).Properties("ReturnValue").Value = 0 AndAlso Not bNetShared Then
+            ("Create", InParam, Nothing).Properties("ReturnValue").Value = SharedFolder.NET_API_STATUS.Success AndAlso Not bNetShared Then
                 Return False
             End If
             Return True
